@@ -908,9 +908,9 @@ Public Class clsSMS_Pro
                     Dim sDD As String
                     Dim sMM As String
                     Dim sYYYY As String
-                    sYYYY = sIdDate.Substring(6, 4)
-                    sMM = sIdDate.Substring(3, 2)
-                    sDD = sIdDate.Substring(0, 2)
+                    sYYYY = sExpiryDate.Substring(6, 4)
+                    sMM = sExpiryDate.Substring(3, 2)
+                    sDD = sExpiryDate.Substring(0, 2)
 
                     If IsNumeric(sDD) Then
                         iDD = CInt(sDD)
