@@ -37,14 +37,14 @@ Public Class LicenceTests
     End Sub
 
     <Fact>
-    Public Sub ClockSetBackBeforeTheCheckedDateIsRefused()
-        Using objLicence As New TestLicence("ClockBack")
+    Public Sub CheckedDateAfterTodayOrTrialMarkedOverIsRefusedWithoutPrompt()
+        Using objLicence As New TestLicence("ClockBack"), objAnswerer As New DialogAnswerer()
             Install(objLicence)
             objLicence.Store("3", Format(Today.AddDays(2), "dd/MM/yyyy") & "12345678")
-            Using objAnswerer As New DialogAnswerer()
-                Assert.Equal(9258L, objLicence.BL.PCk(""))
-                Assert.Empty(objAnswerer.Seen)
-            End Using
+            Assert.Equal(9258L, objLicence.BL.PCk(""))
+            objLicence.Store("3", "XX/12/2026" & "12345678")
+            Assert.Equal(9258L, objLicence.BL.PCk(""))
+            Assert.Empty(objAnswerer.Seen)
         End Using
     End Sub
 
@@ -62,36 +62,16 @@ Public Class LicenceTests
     End Sub
 
     <Fact>
-    Public Sub TrialMarkedOverIsRefusedWithoutPrompt()
-        Using objLicence As New TestLicence("MarkedXX")
-            Install(objLicence)
-            objLicence.Store("3", "XX/12/2026" & "12345678")
-            Using objAnswerer As New DialogAnswerer()
-                Assert.Equal(9258L, objLicence.BL.PCk(""))
-                Assert.Empty(objAnswerer.Seen)
-            End Using
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub AlteredInstallDataIsAnError()
+    Public Sub AlteredDataIsAnError()
         Using objLicence As New TestLicence("Altered")
             Install(objLicence)
-            objLicence.Store("2", "01/01/2026123")
             Dim sMsg As String = ""
-            Assert.Equal(9259L, objLicence.BL.PCk(sMsg))
-            Assert.Contains("part 1A3", sMsg)
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub StoredUnlockCodeThatDoesNotFitIsAnError()
-        Using objLicence As New TestLicence("BadReg5")
-            Install(objLicence)
             objLicence.Store("5", "0123456789ABCDEF01")
-            Dim sMsg As String = ""
             Assert.Equal(9259L, objLicence.BL.PCk(sMsg))
             Assert.Equal("Invalid unlock code", sMsg)
+            objLicence.Store("2", "01/01/2026123")
+            Assert.Equal(9259L, objLicence.BL.PCk(sMsg))
+            Assert.Contains("part 1A3", sMsg)
         End Using
     End Sub
 
