@@ -31,11 +31,13 @@ Friend NotInheritable Class DialogAnswerer
             ElseIf frm IsNot mfrmCopying Then
                 mfrmCopying = frm
                 msClipboard = Clipboard.GetText()
-                Clipboard.Clear()
-                Process.Start("xdotool", "key --window " & frm.Handle.ToInt64() & " ctrl+c").WaitForExit()
+                Copy(frm)
             Else
                 Dim sParts() As String = Clipboard.GetText().Split({msSeparator & Environment.NewLine}, StringSplitOptions.None)
-                If sParts.Length < 4 Then Continue For
+                If sParts.Length < 4 Then
+                    Copy(frm)
+                    Continue For
+                End If
                 mlstHandled.Add(frm)
                 Seen.Add(frm.Text & "|" & sParts(2).Substring(0, sParts(2).Length - Environment.NewLine.Length))
                 If msClipboard <> "" Then Clipboard.SetText(msClipboard)
@@ -43,6 +45,11 @@ Friend NotInheritable Class DialogAnswerer
                 frm.Controls.OfType(Of Button)().First(Function(cmd) sButton Is Nothing OrElse cmd.Text = sButton).PerformClick()
             End If
         Next
+    End Sub
+
+    Private Shared Sub Copy(ByVal frm As Form)
+        Clipboard.Clear()
+        Process.Start("xdotool", "key --window " & frm.Handle.ToInt64() & " ctrl+c").WaitForExit()
     End Sub
 
     ''' <summary>Clicks ctl with the mouse (xdotool), for the controls that have no PerformClick.</summary>
