@@ -86,7 +86,7 @@ Friend Class clsInternetTime
 
     ''' <summary>
     ''' Queries a single server. Returns False on any exception, such as a failed DNS lookup, no
-    ''' reply, or a reply shorter than 48 bytes. Only the first resolved address is tried.
+    ''' reply within 2 s, or a reply shorter than 48 bytes. Only the first resolved address is tried.
     ''' </summary>
     Friend Function bInternetTime(ByRef datInternetTime As DateTime) As Boolean
         bInternetTime = False
@@ -106,6 +106,7 @@ Friend Class clsInternetTime
             Next
             mudpSocket.Send(mby_ntpData, mby_ntpData.Length())
             'NTP Server should return with time
+            mudpSocket.Client.ReceiveTimeout = 2000
             mby_ntpData = mudpSocket.Receive(oIPEndPoint)
             'Offset TRANSMIT TIME = 40
             For i As Integer = 0 To 3
@@ -131,10 +132,12 @@ Friend Class clsInternetTime
     End Function
 
     ''' <summary>
-    ''' Each tick tries the next server. After the first tick the interval becomes 2000 ms, so
-    ''' servers are tried about 2 s apart.
+    ''' Each tick tries the next server. The timer is stopped while a server is tried, so ticks
+    ''' never overlap, and is started again only when that server did not answer. After the first
+    ''' tick the interval becomes 2000 ms, so a server is tried about 2 s after the last one failed.
     ''' </summary>
     Private Sub OnTimedEvent(ByVal source As Object, ByVal e As ElapsedEventArgs)
+        mobjTimer.Stop()
         mobjTimer.Interval = 2000
         miServerNr = miServerNr + 1
         ' Past the last index nothing is tried, and the wait loop in GetInternetUTC sees this
@@ -144,12 +147,16 @@ Friend Class clsInternetTime
         Else
             msServer = msListOfServer(miServerNr)
             mbServerAnswered = bInternetTime(mdatInternetTime)
+            If Not mbServerAnswered Then mobjTimer.Start()
         End If
     End Sub
 
     Friend Function GetInternetUTC(ByRef datInternetTime As DateTime) As Boolean
-        ' -1 makes the first tick, after 200 ms, start at index 0.
+        ' -1 makes the first tick, after 200 ms, start at index 0. An earlier call's answer and
+        ' closed socket are not carried over.
         miServerNr = -1
+        mbServerAnswered = False
+        If mudpSocket.Client Is Nothing Then mudpSocket = New UdpClient
         mobjTimer.Interval = 200
         mobjTimer.Start()
         Do
