@@ -7,12 +7,12 @@ Module Encrypt
 	
 	Friend Function Crypt(ByVal Action As String, ByVal sKey As String, ByVal sSrc As String) As String
 		
-		Dim KeyPos, ValuePos As Integer
-		Dim Residual As Integer
+		Dim KeyPos, Offset As Integer
+		Dim CipherCode As Integer
 		Dim Index As Integer
-		Dim Pivot As Integer
+		Dim CharCode As Integer
 		Dim Dest As String
-		Dim Chip As String
+		Dim PlainChar As String
 		Dim Temp As String
 		Dim Code As Integer
 		
@@ -27,11 +27,11 @@ Module Encrypt
 				Dim RandomBytes(0) As Byte
 				Dim Generator As New System.Security.Cryptography.RNGCryptoServiceProvider()
 				Generator.GetBytes(RandomBytes)
-				ValuePos = RandomBytes(0) Mod 255 + 1
-				If ValuePos > 255 Then
-					ValuePos = 1
+				Offset = RandomBytes(0) Mod 255 + 1
+				If Offset > 255 Then
+					Offset = 1
 				End If
-				Dest = Hex(ValuePos)
+				Dest = Hex(Offset)
 				
 				Code = Dest.Length
 				If Code = 1 Then
@@ -41,65 +41,65 @@ Module Encrypt
 				End If
 				
 				For Index = 0 To sSrc.Length - 1
-					Pivot = AscW(sSrc.Substring(Index, 1))
-					If Pivot > 127 Then
-						Pivot = Asc(sSrc.Substring(Index, 1))
-						If Pivot < 0 Or Pivot > 255 Then
-							Pivot = Asc("A")
+					CharCode = AscW(sSrc.Substring(Index, 1))
+					If CharCode > 127 Then
+						CharCode = Asc(sSrc.Substring(Index, 1))
+						If CharCode < 0 Or CharCode > 255 Then
+							CharCode = Asc("A")
 							MsgBox("Invalid character code in source string (outside ASCII range).", MsgBoxStyle.Information, "Info screen - Warning")
 						End If
 					End If
-					Residual = (Pivot + ValuePos) Mod 255
+					CipherCode = (CharCode + Offset) Mod 255
 					
 					KeyPos = Index Mod sKey.Length
-					Pivot = AscW(sKey.Substring(KeyPos, 1))
-					Pivot = Pivot Mod 256
+					CharCode = AscW(sKey.Substring(KeyPos, 1))
+					CharCode = CharCode Mod 256
 					
-					Residual = Residual Xor Pivot
+					CipherCode = CipherCode Xor CharCode
 					
-					Temp = Hex(Residual)
+					Temp = Hex(CipherCode)
 					If Len(Temp) = 1 Then Temp = "0" & Temp
 					If Len(Temp) > 2 Then Temp = "01"
 					
 					Dest = Dest & Temp
-					ValuePos = Residual
+					Offset = CipherCode
 				Next Index
 				
 			Case "D"
 				
 				sSrc = sSrc.Trim()
-				ValuePos = Val("&H" & sSrc.Substring(0, 2).Trim())
+				Offset = Val("&H" & sSrc.Substring(0, 2).Trim())
 				
 				KeyPos = -1
 				
 				For Index = 2 To sSrc.Length - 2 Step 2
 					
-					Residual = Val("&H" & sSrc.Substring(Index, 2).Trim())
+					CipherCode = Val("&H" & sSrc.Substring(Index, 2).Trim())
 					
 					KeyPos = KeyPos + 1
 					If KeyPos > sKey.Length - 1 Then KeyPos = 0
 					
-					Pivot = AscW(sKey.Substring(KeyPos, 1))
-					Pivot = Pivot Mod 256
+					CharCode = AscW(sKey.Substring(KeyPos, 1))
+					CharCode = CharCode Mod 256
 					
-					Code = Residual Xor Pivot
+					Code = CipherCode Xor CharCode
 					
-					If Code <= ValuePos Then
-						Code = Code - (ValuePos - 255)
+					If Code <= Offset Then
+						Code = Code - (Offset - 255)
 					Else
-						Code = Code - ValuePos
+						Code = Code - Offset
 					End If
 					
 					If Code < 0 Or Code > 255 Then
 						Code = Asc("A")
 					ElseIf Code < 128 Then 
-						Chip = ChrW(Code)
+						PlainChar = ChrW(Code)
 					Else
-						Chip = Chr(Code)
+						PlainChar = Chr(Code)
 					End If
-					Dest = Dest & Chip
+					Dest = Dest & PlainChar
 					
-					ValuePos = Residual
+					Offset = CipherCode
 					
 				Next Index
 				
