@@ -323,10 +323,9 @@ errtag:
 
             ThePrintDialog.Document = ThePrintDocument
 
-            Dim thetext As String = txtPaste.Text
             ' A new reader for each print job makes printing start from the first line. PrintPage
             ' keeps reading from it across pages.
-            objReader = New StringReader(thetext)
+            objReader = New StringReader(txtPaste.Text)
 
             If ThePrintDialog.ShowDialog = DialogResult.OK Then
                 ThePrintDocument.Print()
@@ -459,15 +458,15 @@ errtag:
         Dim line As String = Nothing
         ' Calculate the number of lines per page.
         no_of_lines_per_page = ev.MarginBounds.Height / Me.txtPaste.Font.GetHeight(ev.Graphics)
-        Dim txtex As SolidBrush
-        txtex = New SolidBrush(Color.Black)
+        Dim objBrush As SolidBrush
+        objBrush = New SolidBrush(Color.Black)
         Dim theFont As System.Drawing.Font = Me.txtPaste.Font
         line = objReader.ReadLine
         ' In VB, comparing a string with Nothing treats Nothing as "", so a blank line also ends
         ' the page. The text from UpdateText contains no blank lines.
         Do While count < no_of_lines_per_page And line <> Nothing
             YPos = top_margin + (count * theFont.GetHeight(ev.Graphics))
-            ev.Graphics.DrawString(line, theFont, txtex, left_margin, YPos, New StringFormat)
+            ev.Graphics.DrawString(line, theFont, objBrush, left_margin, YPos, New StringFormat)
             count += 1
             line = objReader.ReadLine
         Loop
@@ -480,7 +479,7 @@ errtag:
             ev.HasMorePages = False
         End If
 
-        txtex.Dispose()
+        objBrush.Dispose()
     End Sub
 
 #End Region
@@ -500,10 +499,10 @@ errtag:
 
 
         Dim sBC As String = txtBoxCodeForWebService.Text
-        Dim sM As String = txtEmailForWebService.Text
-        ' bF tells the service whether an e-mail was given. Empty input exits before the call, so
-        ' the call always receives True.
-        Dim bF As Boolean = IIf(sM = "", False, True)
+        Dim sEmail As String = txtEmailForWebService.Text
+        ' bIsNewsletterOK tells the service whether an e-mail was given. Empty input exits before
+        ' the call, so the call always receives True.
+        Dim bIsNewsletterOK As Boolean = IIf(sEmail = "", False, True)
 
         Dim sMsg As String = ""
 
@@ -521,7 +520,7 @@ errtag:
             End If
 
             ' Check that there is an email
-            If sM = "" Then
+            If sEmail = "" Then
                 MessageBox.Show("Please enter your e-mail or a name in order to register your product.", "E-mail missing", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Warning)
                 Exit Sub
             End If
@@ -543,26 +542,26 @@ errtag:
 
                 ' Connect to the Web service
                 Dim objWS As New MIRARIA.SmsUnlockWebService.Service()
-                Dim s1 As String = ""
+                Dim sAnswer As String = ""
 
                 ' Call the web service
-                s1 = objWS.GetUnlockCode(msProduct, sBC, msSN, sM, bF)
+                sAnswer = objWS.GetUnlockCode(msProduct, sBC, msSN, sEmail, bIsNewsletterOK)
 
                 lblStatusInternet.Text = "Answer Received"
 
                 Me.Cursor = Cursors.Default
 
                 ' If the answer begin by 'Error: ', show the error 
-                If s1.StartsWith("Error: ") Then
+                If sAnswer.StartsWith("Error: ") Then
 
-                    MessageBox.Show(s1.Substring(7), "The unlock request has failed", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Warning)
+                    MessageBox.Show(sAnswer.Substring(7), "The unlock request has failed", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Warning)
                     lblStatusInternet.ForeColor = Color.Red
                     lblStatusInternet.Text = "Failure. Please try again or use the e-mail."
 
-                ElseIf s1.StartsWith("Unlock Code: ") Then
+                ElseIf sAnswer.StartsWith("Unlock Code: ") Then
 
                     ' Report the code
-                    txtUnlockCode.Text = s1.Substring(13)
+                    txtUnlockCode.Text = sAnswer.Substring(13)
                     ' The unlock code from the service goes through the same checks and
                     ' registration as a code typed by hand.
                     RegisterSoftware()
@@ -615,22 +614,22 @@ errtag:
     End Sub
 
     Private Function IsConnectionAvailable(ByVal sWebAddress As String) As Boolean
-        Dim reg As System.Net.WebRequest
-        Dim stream As System.Net.WebResponse
+        Dim objRequest As System.Net.WebRequest
+        Dim objResponse As System.Net.WebResponse
 
         ' Check if Internet connection available
         Try
             Dim testURI As New Uri(sWebAddress)
-            reg = System.Net.WebRequest.Create(testURI)
-            stream = reg.GetResponse()
+            objRequest = System.Net.WebRequest.Create(testURI)
+            objResponse = objRequest.GetResponse()
             ' Only reaching the server matters, so the response is closed at once to free the
             ' connection. Any exception, including a malformed address, gives False.
-            stream.Close()
-            reg = Nothing
+            objResponse.Close()
+            objRequest = Nothing
             Return True
         Catch ex As Exception
             ' No Internet connection or no Web Service found
-            If reg IsNot Nothing Then reg = Nothing
+            If objRequest IsNot Nothing Then objRequest = Nothing
             Return False
         End Try
     End Function
@@ -747,7 +746,7 @@ errtag:
         tabInfo.SelectedTab = tabInfo.TabPages(2)
     End Sub
 
-    Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles llbEmailGotoFromAnotherPC.LinkClicked
+    Private Sub llbEmailGotoFromAnotherPC_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles llbEmailGotoFromAnotherPC.LinkClicked
         tabInfo.SelectedTab = tabInfo.TabPages(3)
     End Sub
 
