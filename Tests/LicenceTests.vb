@@ -1,4 +1,4 @@
-''' <summary>clsSMS_Pro: the licence check (M1, M2, M3) and the rules it rests on.</summary>
+''' <summary>clsSMS_Pro: the licence check and the rules it rests on.</summary>
 Public Class LicenceTests
 
     Private Shared Function Install(ByVal objLicence As TestLicence) As String

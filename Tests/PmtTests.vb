@@ -1,4 +1,4 @@
-''' <summary>PMT: its start with the licence check (P1), the About box (P2) and its web link (P3).</summary>
+''' <summary>PMT: its start with the licence check, the About box and its web link.</summary>
 Public Class PmtTests
 
     Private Shared Function AboutText(ByVal frm As Form, ByVal sName As String) As String

@@ -1,4 +1,4 @@
-''' <summary>SmsUnlockWebService.Service (M10), against the unlock service stand-in.</summary>
+''' <summary>SmsUnlockWebService.Service, against the unlock service stand-in.</summary>
 Public Class ServiceTests
 
     <Fact>

@@ -1,4 +1,4 @@
-''' <summary>frmInfo, the unlock dialog (M4 to M8), opened as PMT opens it.</summary>
+''' <summary>frmInfo, the unlock dialog, opened as PMT opens it.</summary>
 Public Class UnlockDialogTests
 
     Private Const msBoxCode As String = "TST1-BIO2-2222-3333-4444"

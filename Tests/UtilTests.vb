@@ -1,4 +1,4 @@
-''' <summary>clsUtil.CE and Encrypt.Crypt (M9).</summary>
+''' <summary>clsUtil.CE and Encrypt.Crypt.</summary>
 Public Class UtilTests
 
     <Fact>
